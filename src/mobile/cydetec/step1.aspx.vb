@@ -419,10 +419,13 @@ Public Class mobile_CydeTec_step1
         If Page.User.Identity.IsAuthenticated Then
             userData.LoginName = Page.User.Identity.Name
             userData.LoginStatus = UserLogin.Status.Active
+            ' The entered names are read first: loading the record refills the form from it.
+            Dim firstName As String = txtFirstName.Text.Trim
+            Dim lastName As String = txtLastName.Text.Trim
             membershipPresenter.GetExistingUserInformation(userData)
             data = _userInformation
-            data.FirstName = txtFirstName.Text.Trim
-            data.LastName = txtLastName.Text.Trim
+            data.FirstName = firstName
+            data.LastName = lastName
         Else
             data.FirstName = txtFirstName.Text.Trim
             data.LastName = txtLastName.Text.Trim
