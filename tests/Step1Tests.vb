@@ -124,7 +124,7 @@ Public Class Step1Tests
     <Fact>
     Public Sub RefusedSaveShowsThePopupAndMailsTheError()
         Dim email As String = NewEmail()
-        _browser.Open(Step1)
+        Register(NewEmail()) ' the site creates its store on first use
         Browser.Execute("INSERT INTO Users (UserID, EmailAddress, Password, FirstName, LastName, SecurityQuestion, SecurityQuestionAnswer, Status) " &
                         "VALUES (@p0, @p1, 'x', 'A', 'B', 'Q', 'A', 0)", Guid.NewGuid().ToString(), email)
         Register(email)
