@@ -21,11 +21,15 @@ Public Class Step1Tests
         _browser.Post(fields.ToArray())
     End Sub
 
-    Private Sub SignIn(ByVal email As String)
+    ''' <summary>Registers a new account and signs it in; returns its email address.</summary>
+    Private Function SignInAsNewAccount() As String
+        Dim email As String = NewEmail()
+        Register(email)
         _browser.Open("/mobile/cydetec/login.aspx?ReturnUrl=" & Uri.EscapeDataString(Step1))
         _browser.Post("email", email)
         Assert.Equal(Step1, _browser.Location)
-    End Sub
+        Return email
+    End Function
 
     <Fact>
     Public Sub NewVisitorOpensTheBlankRegistrationForm()
@@ -81,11 +85,9 @@ Public Class Step1Tests
 
     <Fact>
     Public Sub SignedInUserSeesTheAccountWithRegistrationInputsHidden()
-        Dim email As String = NewEmail()
-        Register(email)
+        Dim email As String = SignInAsNewAccount()
         Browser.Execute("INSERT OR IGNORE INTO Carts (CartID) VALUES (4711)")
         Browser.Execute("UPDATE Users SET CartID = 4711 WHERE EmailAddress = @p0", email)
-        SignIn(email)
 
         _browser.Open(Step1)
         Assert.Contains("value=""Mary-Ann""", _browser.Field("txtFirstName"))
@@ -99,9 +101,7 @@ Public Class Step1Tests
 
     <Fact>
     Public Sub SignedInUserChangesTheName()
-        Dim email As String = NewEmail()
-        Register(email)
-        SignIn(email)
+        SignInAsNewAccount()
         _browser.Open(Step1)
         _browser.Post("txtFirstName", "Maria", "txtLastName", "Smith", "btnNext", "Next")
         Assert.Equal("/mobile/cydetec/step1cont.aspx", _browser.Location)
@@ -113,9 +113,7 @@ Public Class Step1Tests
 
     <Fact>
     Public Sub BackAsSignedInUserGoesToRewardStatus()
-        Dim email As String = NewEmail()
-        Register(email)
-        SignIn(email)
+        SignInAsNewAccount()
         _browser.Open(Step1)
         _browser.Post("btnBack", "Back")
         Assert.Equal("/mobile/cydetec/user/rewardstatus.aspx", _browser.Location)
