@@ -3,23 +3,29 @@ Imports System.Web.UI
 Namespace MinoLix.Web.UI
 
     ''' <summary>
-    ''' Base of the site's pages: gives them the signed-in user's Profile.
+    ''' Base of the site's pages: gives them the signed-in user's Profile, read once a request.
     ''' </summary>
     Public Class BasePage
         Inherits Page
 
+        Private _profile As UserProfile
+
         Protected ReadOnly Property Profile() As UserProfile
             Get
-                Return New UserProfile(User.Identity.Name)
+                If _profile Is Nothing Then
+                    _profile = New UserProfile(User.Identity.Name)
+                End If
+                Return _profile
             End Get
         End Property
     End Class
 
     Public Class UserProfile
-        Private ReadOnly _loginName As String
+        Private ReadOnly _cartID As Integer
 
         Public Sub New(ByVal loginName As String)
-            _loginName = loginName
+            Dim row() As Object = DataStore.Row("SELECT CartID FROM Users WHERE EmailAddress = @name", "@name", loginName)
+            _cartID = If(row Is Nothing, 0, CInt(row(0)))
         End Sub
 
         ''' <summary>
@@ -27,8 +33,7 @@ Namespace MinoLix.Web.UI
         ''' </summary>
         Public ReadOnly Property CartID() As Integer
             Get
-                Dim row() As Object = DataStore.Row("SELECT CartID FROM Users WHERE EmailAddress = @name", "@name", _loginName)
-                Return If(row Is Nothing, 0, CInt(row(0)))
+                Return _cartID
             End Get
         End Property
     End Class
