@@ -44,7 +44,7 @@ Public Class mobile_CydeTec_step1
         If Request.IsAuthenticated Then
             ' A cart ID of zero or less is treated as no cart (0).
             If Profile.CartID > 0 Then
-                CartID = Integer.Parse(Profile.CartID)
+                CartID = Profile.CartID
             Else
                 CartID = 0
             End If
