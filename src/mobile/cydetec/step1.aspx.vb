@@ -114,8 +114,7 @@ Public Class mobile_CydeTec_step1
                 Else
                     ' SaveUserProfile returns False when no user with the entered email is found
                     ' after the save.
-                    Dim e2x As New Exception("An error occurred while attempting to save the user profile information. The user profile does not exist.")
-                    Diagnostics.CurrentContext.SendErrorEmail(e2x)
+                    Diagnostics.CurrentContext.SendErrorEmail(New Exception("An error occurred while attempting to save the user profile information. The user profile does not exist."))
                     ModalPopup.ShowPopup(GenericPopupMobile.PopUpButton.OK, GenericPopupMobile.PopUpIcon.Alert, "Save User Profile", "An error occurred while attempting to save the user profile information.", String.Empty, String.Empty)
                 End If
             End If
